@@ -10,9 +10,31 @@ Public Class DPT_conversion
 
 #Region "toDPT"
 
+    ''' <summary>
+    ''' Three-level group address 'main/middle/sub' as two bytes: main 0–31 in 5 bits, middle 0–7
+    ''' in 3 bits and sub 0–255 in 8 bits. E.g. '1/2/3' gives 00001 010 00000011, so '0x0A 0x03 '.
+    ''' </summary>
     <ComVisible(True)> _
     Public Function getAddress(ByVal address As String) As String
-        Return "|x| Method not implemented"
+        Dim tmp() As String
+        Dim tmpBin As String
+        Try
+            ' At most three parts, so a fourth level stays in the sub part and CInt throws on it.
+            tmp = address.Split(New Char() {"/"c}, 3)
+
+            If CInt(tmp(0)) < 0 Or CInt(tmp(0)) > 31 Or CInt(tmp(1)) < 0 Or CInt(tmp(1)) > 7 Or CInt(tmp(2)) < 0 Or CInt(tmp(2)) > 255 Then Return "|x| Data is out of range"
+
+            tmpBin = decToBin(tmp(0))
+            getAddress = StrDup(5 - tmpBin.Length, "0") & tmpBin
+            tmpBin = decToBin(tmp(1))
+            getAddress &= StrDup(3 - tmpBin.Length, "0") & tmpBin
+            tmpBin = decToBin(tmp(2))
+            getAddress &= StrDup(8 - tmpBin.Length, "0") & tmpBin
+
+            Return binToHexStr(getAddress)
+        Catch ex As Exception
+            Return "|x| Error converting address " & address
+        End Try
     End Function
 
     <ComVisible(True)> _
@@ -1880,10 +1902,10 @@ Public Class DPT_conversion
     Private Function decToBin(ByVal dec As String) As String
         decToBin = ""
         Dim tmp As Double
-        ' Parses with CDbl, so numbers and numeric text are both accepted. Returns the shortest
-        ' form with no sign, e.g. 11 gives '1011' and 0 gives '0'; callers pad the result and pass
-        ' magnitudes.
-        tmp = CDbl(dec)
+        ' Parses with CDbl, so numbers and numeric text are both accepted, and rounds to the
+        ' nearest whole number, e.g. 127.5 gives 128. Returns the shortest form with no sign, e.g.
+        ' 11 gives '1011' and 0 gives '0'; callers pad the result and pass magnitudes.
+        tmp = Math.Round(CDbl(dec))
         If tmp = 0 Then
             decToBin = "0"
         Else
