@@ -63,14 +63,14 @@ Public Class MiniMeterConfiguration
 
     End Sub
 
-    ' Check if MiniMeter_data.mdb exists, else copy from application folder
+    ' Check if MiniMeter_Data.mdb exists, else copy from application folder
     ' ---------------------------------------------------------------------
     Private Sub checkData()
 
         Try
-            Dim musicConfig As New System.IO.FileInfo(dataPath & "MiniMeter_data.mdb")                          ' Set file
+            Dim musicConfig As New System.IO.FileInfo(dataPath & "MiniMeter_Data.mdb")                          ' Set file
             If musicConfig.Exists = False Then
-                My.Computer.FileSystem.CopyFile(appPath & "\Data\MiniMeter_Data.mdb", dataPath & "MiniMeter_data.mdb", False)      ' If not exists - create from application folder
+                My.Computer.FileSystem.CopyFile(appPath & "\Data\MiniMeter_Data.mdb", dataPath & "MiniMeter_Data.mdb", False)      ' If not exists - create from application folder
             End If
         Catch ex As Exception
             MsgBox("Error at startup" & vbNewLine & "Application will exit" & vbNewLine & "Message: " & ex.Message)     ' Incase of error - display message
