@@ -63,6 +63,7 @@ Public Class MiniMeter
 
         ' Without the database, the configuration tool is started and this form closes.
         checkData()
+        If Not File.Exists(dataPath & "MiniMeter_Data.mdb") Then Exit Sub
 
         'Skapa klasser
         Me.mMeters = New ArrayList
@@ -121,7 +122,7 @@ Public Class MiniMeter
 
     Private Sub checkData()
         Try
-            Dim fil As FileInfo = New FileInfo(dataPath & "MiniMeter_data.mdb")
+            Dim fil As FileInfo = New FileInfo(dataPath & "MiniMeter_Data.mdb")
             If Not fil.Exists Then
                 System.Diagnostics.Process.Start("MiniMeter Configuration.exe")
                 Me.Close()
