@@ -61,7 +61,8 @@ Public Class MiniMeter
         ' parent.
         dataPath = dataPath.Substring(0, dataPath.LastIndexOf("\") + 1)
 
-        ' Without the database, the configuration tool is started and this form closes.
+        ' Without the database, the configuration tool is started, this form closes and the rest of
+        ' the start is skipped.
         checkData()
         If Not File.Exists(dataPath & "MiniMeter_Data.mdb") Then Exit Sub
 

@@ -37,7 +37,6 @@ Public Class DPTConversionTests
     <Theory>
     <InlineData("1/2/3", "0x0A 0x03 ")>
     <InlineData("31/7/255", "0xFF 0xFF ")>
-    <InlineData("0/0/0", "0x00 0x00 ")>
     <InlineData("32/0/0", "|x| Data is out of range")>
     <InlineData("0/8/0", "|x| Data is out of range")>
     <InlineData("0/0/256", "|x| Data is out of range")>

@@ -29,6 +29,15 @@ Public Class MiniMeterTests
         sendTelegram(port, address & " " & conv.toDPT(dpt, value))
     End Sub
 
+    ' Waits until the telegrams sent so far have arrived: the stand-in takes them in order, so once
+    ' the shown meter has shown a fault and then running again, all sent before have come.
+    Private Sub received()
+        For Each fault As Integer In {1, 0}
+            send("1/1/3", "1.001", fault)
+            Assert.True(waitFor(Function() text("L_statusText") = If(fault = 1, "Meter fault", "Meter running")))
+        Next
+    End Sub
+
     Private Function text(ByVal name As String) As String
         Return find(Of Control)(form, name).Text
     End Function
@@ -52,7 +61,7 @@ Public Class MiniMeterTests
         send("2/1/1", "7.001", 2500)
         send("2/1/2", "14.001", 800)
         send("2/1/3", "1.001", 1)
-        Threading.Thread.Sleep(300)
+        received()
 
         find(Of ComboBox)(form, "C_meter").SelectedIndex = 1
         Assert.Equal(CStr(2.5) & " kWh", text("L_energy"))
@@ -71,7 +80,7 @@ Public Class MiniMeterTests
         Assert.Equal(CStr(12.345) & " kWh", text("L_energy"))
         Assert.Equal("2 kW", text("L_power"))
         Assert.Equal(CStr(1.2) & " kW", text("L_min"))
-        Assert.Equal(CStr(1.5666).Substring(0, 6) & " kW", text("L_mid"))
+        Assert.Equal(CStr(1.5666) & " kW", text("L_mid"))
         Assert.StartsWith("Updated ", text("L_powerTag"))
 
         send("1/1/3", "1.001", 1)
@@ -79,7 +88,7 @@ Public Class MiniMeterTests
 
         ' A telegram to the other meter leaves the labels alone.
         send("2/1/1", "7.001", 9000)
-        Threading.Thread.Sleep(300)
+        received()
         Assert.Equal(CStr(12.345) & " kWh", text("L_energy"))
     End Sub
 
@@ -176,6 +185,7 @@ Public Class MiniMeterWithoutDatabaseTests
             Assert.True(waitFor(Function() File.Exists(Path.Combine(dir, "MiniMeter_Data.mdb"))))
         Finally
             killStarted("MiniMeter Configuration.exe", started)
+            killStarted("MiniMeter.exe", started)
         End Try
     End Sub
 
