@@ -38,33 +38,29 @@ Public Module FormTestHelper
         End Using
     End Sub
 
-    ' Every row, its columns joined with "|"
+    ' Every row, its columns joined with "|", read through the programs' own database class
     Public Function meterRows(ByVal dir As String) As List(Of String)
-        Dim rows As New List(Of String)
-        Using conn As New SqliteConnection("Data Source=" & Path.Combine(dir, "MiniMeter_Data.mdb"))
-            conn.Open()
-            Using cmd As New SqliteCommand("SELECT " & Columns & " FROM meterObject", conn)
-                Using reader As SqliteDataReader = cmd.ExecuteReader()
-                    While reader.Read()
-                        Dim row(5) As String
-                        For i As Integer = 0 To 5
-                            row(i) = reader(i).ToString()
-                        Next
-                        rows.Add(String.Join("|", row))
-                    End While
-                End Using
-            End Using
-        End Using
-        Return rows
+        Dim sql As New TB_sql.TB_sql()
+        sql.open(dir & Path.DirectorySeparatorChar, "MiniMeter_Data.mdb", "")
+        meterRows = New List(Of String)
+        For Each row As String() In sql.getTable("SELECT " & Columns & " FROM meterObject")
+            meterRows.Add(String.Join("|", row))
+        Next
+        sql.closeSql()
     End Function
 
     Public Function find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
-    ' Raises a control's Click as a mouse click does, for controls without PerformClick
+    ' Raises a control's event as the mouse does, e.g. raise(pane, "OnMouseDown", args)
+    Public Sub raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {args})
+    End Sub
+
+    ' Raises a control's Click, for controls without PerformClick
     Public Sub click(ByVal target As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
+        raise(target, "OnClick", EventArgs.Empty)
     End Sub
 
     ' Pumps messages until the condition holds, for at most ten seconds

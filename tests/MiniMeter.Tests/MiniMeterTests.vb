@@ -146,10 +146,9 @@ Public Class MiniMeterTests
 
         Dim x As Integer = form.Location.X
         Dim pane As Panel = find(Of Panel)(form, "TopPane")
-        Dim mouse As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(Control).GetMethod("OnMouseDown", mouse).Invoke(pane, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
-        GetType(Control).GetMethod("OnMouseMove", mouse).Invoke(pane, New Object() {New MouseEventArgs(MouseButtons.Left, 0, 15, 10, 0)})
-        GetType(Control).GetMethod("OnMouseUp", mouse).Invoke(pane, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 15, 10, 0)})
+        raise(pane, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+        raise(pane, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 15, 10, 0))
+        raise(pane, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 15, 10, 0))
         Assert.Equal(x + 5, form.Location.X)
 
         find(Of Button)(form, "B_close").PerformClick()
