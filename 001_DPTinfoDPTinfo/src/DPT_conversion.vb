@@ -303,7 +303,7 @@ Public Class DPT_conversion
 
         ' The tmpBin test keeps unknown subtypes, where maxValue stays 0, on the not-implemented
         ' message instead of out of range.
-        If tmpBin <> "" And data > maxValue Then
+        If tmpBin <> "" And (data < 0 Or data > maxValue) Then
             toDPT_5xxx = "|x| Data is out of range"
         ElseIf tmpBin <> "" Then
             toDPT_5xxx = StrDup(8 - tmpBin.Length, "0") & tmpBin
@@ -452,9 +452,8 @@ Public Class DPT_conversion
                 If data < 0 Then sign = True
                 data = Math.Abs(data)
 
-                ' The search starts at exponent 1, not 0, so every value is encoded with E of at
-                ' least 1 and a step of at least 0.02.
-                tmpExp = 1
+                ' The search starts at exponent 0, so a value up to 20.47 is encoded in steps of 0.01.
+                tmpExp = 0
                 tmpMan = data / (0.01 * 2 ^ tmpExp)
 
                 ' 2047 is the largest 11-bit magnitude. Each step doubles the scale, so the loop
@@ -470,7 +469,7 @@ Public Class DPT_conversion
                 strMan = StrDup(12 - strMan.Length, "0") & strMan
 
                 ' Negation is done on the padded 12-bit mantissa, so its top bit becomes the sign
-                ' bit. E.g. -5: M = 250 = 000011111010, negated 111100000110, giving '0x8F 0x06 '.
+                ' bit. E.g. -5: M = 500 = 000111110100, negated 111000001100, giving '0x86 0x0C '.
                 If sign = True Then strMan = to2Comp(strMan)
 
                 ' Splits the 12-bit mantissa around the exponent. Its first bit goes first as the
@@ -505,8 +504,8 @@ Public Class DPT_conversion
 
             data = Math.Abs(data)
 
-            ' Same exponent search as toDPT_9xxx, starting at exponent 1.
-            tmpExp = 1
+            ' Same exponent search as toDPT_9xxx, starting at exponent 0.
+            tmpExp = 0
             tmpMan = data / (0.01 * 2 ^ tmpExp)
 
             While tmpMan > 2047
@@ -547,7 +546,7 @@ Public Class DPT_conversion
                 Dim tmpExp As Integer
                 Dim tmpMan As Single
 
-                tmpExp = 1
+                tmpExp = 0
                 tmpMan = data / (0.01 * 2 ^ tmpExp)
 
                 While tmpMan > 2047
@@ -1548,8 +1547,10 @@ Public Class DPT_conversion
             tmpMan = 0
             If tmpBin.StartsWith("0") Then strSign = 1 Else strSign = -1
             tmpExp = binToDec(tmpBin.Substring(1, 8)) - 127
-            ' Adds the implicit leading 1 to the 23-bit fraction.
-            tmpMan = 1 + binToDecFraction(tmpBin.Substring(9))
+            ' Adds the implicit leading 1 to the 23-bit fraction, except where the exponent bits are
+            ' all 0: zero and the smallest values have no leading 1 and the exponent -126.
+            tmpMan = binToDecFraction(tmpBin.Substring(9))
+            If tmpExp = -127 Then tmpExp = -126 Else tmpMan = 1 + tmpMan
 
             fromDPT_14xxx = strSign * tmpMan * 2 ^ tmpExp
 

@@ -66,13 +66,14 @@ Public Class DPTConversionTests
     <InlineData("6.020", "A_C__, mode 1", "0xA2 ", "A_C__, mode 1")>
     <InlineData("7.001", "1000", "0x03 0xE8 ", "1000 pulses")>
     <InlineData("8.001", "-1", "0xFF 0xFF ", "-1 pulses")>
-    <InlineData("9.002", "-5", "0x8F 0x06 ", "-5 K")>
+    <InlineData("9.002", "-5", "0x86 0x0C ", "-5 K")>
     <InlineData("9.004", "20.48", "0x0C 0x00 ", "20.48 Lux")>
     <InlineData("10.001", "Monday, 14.05:30", "0x2E 0x05 0x1E ", "Monday, 14.05:30")>
     <InlineData("11.001", "2024-03-15", "0x0F 0x03 0x18 ", "2024-03-15")>
     <InlineData("12.001", "4294967295", "0xFF 0xFF 0xFF 0xFF ", "4294967295 pulses")>
     <InlineData("13.001", "-2147483648", "0x80 0x00 0x00 0x00 ", "-2147483648 pulses")>
     <InlineData("14.056", "1.5", "0x3F 0xC0 0x00 0x00 ", "1.5 W")>
+    <InlineData("14.056", "0", "0x00 0x00 0x00 0x00 ", "0 W")>
     <InlineData("15.000", "123456, 1000, 3", "0x12 0x34 0x56 0x83 ", "123456, 1000, 3")>
     Public Sub EncodeDecodeRoundTrip(ByVal dpt As String, ByVal value As String, ByVal telegram As String, ByVal reading As String)
         Assert.Equal(telegram, conv.toDPT(dpt, value))
