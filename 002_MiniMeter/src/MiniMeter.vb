@@ -78,6 +78,7 @@ Public Class MiniMeter
         Catch ex As Exception
             MsgBox("Error opening database. Application will close!" & vbCrLf & "Inner exception: " & ex.Message)
             Me.Close()
+            Exit Sub
         End Try
 
         getLangSettings()
@@ -113,8 +114,8 @@ Public Class MiniMeter
             End If
 
             ' Setting the index raises SelectedIndexChanged, which reads meter 0 from the bus at
-            ' once instead of waiting for events.
-            C_meter.SelectedIndex = 0
+            ' once instead of waiting for events. With no meters there is nothing to select.
+            If C_meter.Items.Count > 0 Then C_meter.SelectedIndex = 0
             currentMeter = 0
         Else
             addLog("X: " & langMain(6) & " " & langMain(7) & " " & langMain(13) & "!", True)

@@ -161,6 +161,35 @@ Public Class MiniMeterTests
 End Class
 
 ''' <summary>
+''' MiniMeter started on a database that holds no meters, or that cannot be read.
+''' </summary>
+Public Class MiniMeterStartTests
+
+    <Fact>
+    Public Sub AnEmptyMeterTableStillOpensTheBus()
+        newWorkDir(True)
+        useFreePort()
+        Dim form As New Global.MiniMeter.MiniMeter()
+        form.Show()
+        Assert.Equal("0 energy meters", find(Of Control)(form, "L_antal").Text)
+        Assert.Equal("Connected to KNX", find(Of Control)(form, "T_status").Text)
+        find(Of Button)(form, "B_close").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadableDatabaseClosesWithoutOpeningTheBus()
+        Dim dir As String = newWorkDir(False)
+        File.WriteAllText(Path.Combine(dir, "MiniMeter_Data.mdb"), "")
+        useFreePort()
+        Dim form As New Global.MiniMeter.MiniMeter()
+        Dim message As String = answerMsgBox("OK", Sub() form.Show())
+        Assert.StartsWith("Error opening database", message)
+        Assert.Null(form.GetType().GetField("_knx", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form))
+    End Sub
+
+End Class
+
+''' <summary>
 ''' MiniMeter started as a user starts it, in a folder without the database.
 ''' </summary>
 Public Class MiniMeterWithoutDatabaseTests
