@@ -46,20 +46,24 @@ Public Class TB_sql
         execute(sql)
     End Sub
 
-    Public Sub updateRow(ByVal sql As String)
-        execute(sql)
+    ' values fill the parameters @p0, @p1 … of sql, in order
+    Public Sub updateRow(ByVal sql As String, ByVal ParamArray values() As Object)
+        execute(sql, values)
     End Sub
 
-    Public Sub deleteRow(ByVal sql As String)
-        execute(sql)
+    Public Sub deleteRow(ByVal sql As String, ByVal ParamArray values() As Object)
+        execute(sql, values)
     End Sub
 
     Public Sub closeSql()
         conn.Close()
     End Sub
 
-    Private Sub execute(ByVal sql As String)
+    Private Sub execute(ByVal sql As String, ByVal ParamArray values() As Object)
         Using cmd As New SqliteCommand(sql, conn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
             cmd.ExecuteNonQuery()
         End Using
     End Sub

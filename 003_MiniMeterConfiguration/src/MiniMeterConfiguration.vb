@@ -29,11 +29,12 @@ Public Class MiniMeterConfiguration
         ' Needs dataPath set above, and must run before openSQL so the database file exists when
         ' it is opened.
         checkData()                                                                         ' Call function to check if Data is installed
+        If Not System.IO.File.Exists(dataPath & "MiniMeter_Data.mdb") Then Exit Sub          ' Copy failed - checkData has closed
 
         L_info.Text = "Version " & My.Application.Info.Version.Major & "." & _
                         My.Application.Info.Version.Minor & "." & _
-                        My.Application.Info.Version.MajorRevision & "." & _
-                        My.Application.Info.Version.MinorRevision()                        ' Setting version info
+                        My.Application.Info.Version.Build & "." & _
+                        My.Application.Info.Version.Revision                               ' Setting version info
 
         ' This raises C_lang_SelectedIndexChanged, but that handler skips setLang because the
         ' value equals CurrentLang. It is not in the Try, so setLang is not run twice.
@@ -102,8 +103,9 @@ Public Class MiniMeterConfiguration
         Dim rows As ArrayList
 
         Try
-            ' The column order gives the array indexes 0 to 5 that setPlayer and B_save_Click use.
-            rows = sql.getTable("SELECT meterName, activeEnergyAddress, activeEnergyDPT, activePowerAddress, activePowerDPT, faultAddress FROM meterObject") ' Get meters from DB
+            ' The column order gives the array indexes 0 to 5 that setPlayer and B_save_Click use, and
+            ' 6, the rowid, by which B_delete_Click and B_save_Click find the meter's row.
+            rows = sql.getTable("SELECT meterName, activeEnergyAddress, activeEnergyDPT, activePowerAddress, activePowerDPT, faultAddress, rowid FROM meterObject") ' Get meters from DB
 
             For i As Integer = 0 To rows.Count - 1                                                      ' Loop thru all rows and read data
                 addPlayer(rows(i))                                                                      ' Add meter object
@@ -150,13 +152,18 @@ Public Class MiniMeterConfiguration
         Try
             ' The tree count limits both stored and new meters to maxObjects.
             If Tree_zon.Nodes.Count < maxObjects Then
-                ' The number is the count plus one. With 3 meters this gives "New zone 4", and the
-                ' node text on the tree line is the same string.
-                Dim newMeter() As String = {"New zone " & (Tree_zon.Nodes.Count + 1), "", "", "", "", ""}             ' Set default info
+                ' The number is the count plus one, or the next one above it that no meter has. With 3
+                ' meters this gives "New zone 4", and the node text on the tree line is the same string.
+                Dim number As Integer = Tree_zon.Nodes.Count + 1
+                While Tree_zon.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "New zone " & number)
+                    number = number + 1
+                End While
+                Dim newMeter() As String = {"New zone " & number, "", "", "", "", "", ""}             ' Set default info
                 ' The DPT fields start empty, and setDPT then shows the first type.
                 sql.addRow("INSERT INTO meterObject (meterName, activeEnergyAddress, activeEnergyDPT, activePowerAddress, activePowerDPT, faultAddress) VALUES ('" & newMeter(0) & "', '" & newMeter(1) & "', '" & newMeter(2) & "', '" & newMeter(3) & "', '" & newMeter(4) & "', '" & newMeter(5) & "')")
+                newMeter(6) = sql.getTable("SELECT last_insert_rowid()")(0)(0)                  ' Rowid of the new row
                 meters.Add(newMeter)
-                Tree_zon.Nodes.Add("New zone " & Tree_zon.Nodes.Count + 1)
+                Tree_zon.Nodes.Add(newMeter(0))
             Else
                 MsgBox("Number of objects is restricted to " & maxObjects)
             End If
@@ -175,9 +182,9 @@ Public Class MiniMeterConfiguration
             box = MsgBox("Do you want to delete zone '" & Tree_zon.SelectedNode.Text & "'?" & vbNewLine & "This can not be undone.", MsgBoxStyle.YesNo, "Confirm delete")     ' Show confirm dialog
 
             If box = DialogResult.Yes Then
-                ' view_ID is the selected node's index, set in Tree_zon_AfterSelect. The quotes
-                ' are doubled to keep the name a single SQL string literal.
-                sql.deleteRow("DELETE FROM meterObject WHERE meterName = '" & Tree_zon.Nodes(view_ID).Text.Replace("'", "''") & "'")            ' Delete from database
+                ' view_ID is the selected node's index, set in Tree_zon_AfterSelect. Only the row with
+                ' that meter's rowid is deleted, also where another meter has the same name.
+                sql.deleteRow("DELETE FROM meterObject WHERE rowid = @p0", meters(view_ID)(6))            ' Delete from database
                 ' Removed from the list before the tree, while SelectedNode still gives the index.
                 meters.RemoveAt(Tree_zon.SelectedNode.Index)                                                                ' Delete from list
                 Tree_zon.Nodes.Remove(Tree_zon.SelectedNode)                                                                ' Delete from tree
@@ -196,14 +203,11 @@ Public Class MiniMeterConfiguration
             ' Keeps the text before the first comma, so "12.001, EIS11" is stored as "12.001", the
             ' form setDPT matches. Text typed with no comma makes IndexOf return -1, Substring
             ' throws, and nothing is saved.
-            Dim saveConfig() As String = {P_0.Text, P_1.Text, P_2.Text.Substring(0, P_2.Text.IndexOf(",")), P_3.Text, P_4.Text.Substring(0, P_4.Text.IndexOf(",")), P_5.Text}    ' Set array with new values
-            ' The WHERE clause uses the node text, which still holds the old name because the tree
-            ' is renamed only after this. meterName is the only link between a tree entry and its
-            ' row, so every row with that name is changed.
-            sql.updateRow("UPDATE meterObject SET meterName = '" & saveConfig(0).Replace("'", "''") & "', activeEnergyAddress = '" & saveConfig(1).Replace("'", "''") & "', activeEnergyDPT = '" & saveConfig(2).Replace("'", "''") & "', activePowerAddress = '" & saveConfig(3).Replace("'", "''") & "', activePowerDPT = '" & saveConfig(4).Replace("'", "''") & "', faultAddress = '" & saveConfig(5).Replace("'", "''") & "' WHERE meterName = '" & Tree_zon.Nodes(view_ID).Text.Replace("'", "''") & "'")
+            Dim saveConfig() As String = {P_0.Text, P_1.Text, P_2.Text.Substring(0, P_2.Text.IndexOf(",")), P_3.Text, P_4.Text.Substring(0, P_4.Text.IndexOf(",")), P_5.Text, meters(view_ID)(6)}    ' Set array with new values
+            ' The WHERE clause uses the meter's rowid, so only its own row is changed, also where
+            ' another meter has the same name.
+            sql.updateRow("UPDATE meterObject SET meterName = '" & saveConfig(0).Replace("'", "''") & "', activeEnergyAddress = '" & saveConfig(1).Replace("'", "''") & "', activeEnergyDPT = '" & saveConfig(2).Replace("'", "''") & "', activePowerAddress = '" & saveConfig(3).Replace("'", "''") & "', activePowerDPT = '" & saveConfig(4).Replace("'", "''") & "', faultAddress = '" & saveConfig(5).Replace("'", "''") & "' WHERE rowid = @p0", saveConfig(6))
             meters(view_ID) = saveConfig                                                           ' Update array
-            ' Must follow the database update, because the update finds the row by the old node
-            ' text.
             Tree_zon.Nodes(view_ID).Text = P_0.Text                                               ' Update list title
         Catch ex As Exception
             MsgBox("Error saving" & vbNewLine & "Message: " & ex.Message)    ' Send error message

@@ -63,6 +63,19 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub ANewMeterTakesANameNoOtherMeterHas()
+        start()
+        For i As Integer = 1 To 3
+            find(Of Button)(form, "B_new").PerformClick()
+        Next
+        tree.SelectedNode = tree.Nodes(1)
+        answerMsgBox("Yes", Sub() find(Of Button)(form, "B_delete").PerformClick())
+        find(Of Button)(form, "B_new").PerformClick()
+        Assert.Equal({"New zone 1", "New zone 3", "New zone 4"}, tree.Nodes.Cast(Of TreeNode)().Select(Function(node) node.Text).ToArray())
+        Assert.Equal({"New zone 1|||||", "New zone 3|||||", "New zone 4|||||"}, meterRows(dir).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub SelectedMeterIsShownAndSaved()
         addMeter(dir, "House", "1/1/1", "12.001", "1/1/2", "14.001", "1/1/3")
         addMeter(dir, "Garage", "2/1/1", "7.001", "2/1/2", "14.001", "2/1/3")
@@ -99,6 +112,20 @@ Public Class ConfigurationTests
         Assert.Equal("Garage", tree.Nodes(0).Text)
         Assert.Equal(1, tree.Nodes.Count)
         Assert.Equal({"Garage|2/1/1|7.001|2/1/2|14.001|2/1/3"}, meterRows(dir).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub MetersThatShareANameAreSavedAndDeletedOneByOne()
+        addMeter(dir, "House", "1/1/1", "12.001", "1/1/2", "14.001", "1/1/3")
+        addMeter(dir, "House", "2/1/1", "7.001", "2/1/2", "14.001", "2/1/3")
+        start()
+        tree.SelectedNode = tree.Nodes(1)
+        find(Of TextBox)(form, "P_1").Text = "2/2/1"
+        find(Of Button)(form, "B_save").PerformClick()
+        Assert.Equal({"House|1/1/1|12.001|1/1/2|14.001|1/1/3", "House|2/2/1|7.001|2/1/2|14.001|2/1/3"}, meterRows(dir).ToArray())
+
+        answerMsgBox("Yes", Sub() find(Of Button)(form, "B_delete").PerformClick())
+        Assert.Equal({"House|1/1/1|12.001|1/1/2|14.001|1/1/3"}, meterRows(dir).ToArray())
     End Sub
 
     <Fact>
