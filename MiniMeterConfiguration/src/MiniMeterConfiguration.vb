@@ -20,7 +20,7 @@ Public Class MiniMeterConfiguration
     Private dptArr() As String = {"7.001, EIS10", "12.001, EIS11", "14.001, EIS9"}          ' Different available data types
 
 
-    Private Sub MusicConfiguration_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MiniMeterConfiguration_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         appPath = Application.StartupPath                                                   ' Set app path
         dataPath = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData        ' Get path to ApplicationData
@@ -50,7 +50,7 @@ Public Class MiniMeterConfiguration
 
             openSQL()                                                                       ' Open SQL
 
-            readPlayers()                                                                   ' Read meters from database
+            readMeters()                                                                    ' Read meters from database
 
             P_2.Items.AddRange(dptArr)                                                      ' Populate dpt combobox
             P_4.Items.AddRange(dptArr)                                                      ' Populate dpt combobox
@@ -69,8 +69,8 @@ Public Class MiniMeterConfiguration
     Private Sub checkData()
 
         Try
-            Dim musicConfig As New System.IO.FileInfo(dataPath & "MiniMeter_Data.mdb")                          ' Set file
-            If musicConfig.Exists = False Then
+            Dim dataFile As New System.IO.FileInfo(dataPath & "MiniMeter_Data.mdb")                             ' Set file
+            If dataFile.Exists = False Then
                 My.Computer.FileSystem.CopyFile(appPath & "\Data\MiniMeter_Data.mdb", dataPath & "MiniMeter_Data.mdb", False)      ' If not exists - create from application folder
             End If
         Catch ex As Exception
@@ -97,18 +97,17 @@ Public Class MiniMeterConfiguration
 
     ' Read meters from database
     ' -------------------------
-    Private Sub readPlayers()
+    Private Sub readMeters()
 
-        Dim sqlError As String = ""
         Dim rows As ArrayList
 
         Try
-            ' The column order gives the array indexes 0 to 5 that setPlayer and B_save_Click use, and
+            ' The column order gives the array indexes 0 to 5 that setMeter and B_save_Click use, and
             ' 6, the rowid, by which B_delete_Click and B_save_Click find the meter's row.
             rows = sql.getTable("SELECT meterName, activeEnergyAddress, activeEnergyDPT, activePowerAddress, activePowerDPT, faultAddress, rowid FROM meterObject") ' Get meters from DB
 
             For i As Integer = 0 To rows.Count - 1                                                      ' Loop thru all rows and read data
-                addPlayer(rows(i))                                                                      ' Add meter object
+                addMeter(rows(i))                                                                       ' Add meter object
             Next
         Catch ex As Exception
             Throw New Exception(ex.Message)
@@ -118,7 +117,7 @@ Public Class MiniMeterConfiguration
 
     ' Add new meter object
     ' --------------------
-    Private Sub addPlayer(ByVal config As String())
+    Private Sub addMeter(ByVal config As String())
 
         Try
             meters.Add(config)                                                  ' Add meter to the array
@@ -137,7 +136,7 @@ Public Class MiniMeterConfiguration
             ' Any exception is ignored, so the settings panel keeps its previous contents and
             ' state.
             view_ID = Tree_zon.SelectedNode.Index
-            setPlayer(meters(view_ID))
+            setMeter(meters(view_ID))
             GB_para.Enabled = True
 
         Catch ex As Exception
@@ -242,7 +241,7 @@ Public Class MiniMeterConfiguration
 
     ' Fill info for meter to show current config
     ' ------------------------------------------
-    Private Sub setPlayer(ByVal config As String())
+    Private Sub setMeter(ByVal config As String())
 
         P_0.Text = config(0)
         P_1.Text = config(1)
