@@ -429,11 +429,9 @@ Public Class DPT_conversion
     ''' mantissa bits. E.g. 20.48 gives M = 1024 at E = 1, bits 0 0001 10000000000, so '0x0C 0x00 '.
     ''' </summary>
     Private Function toDPT_9xxx(ByVal dpt As String, ByVal data As Single) As String
-        Dim tmpBin As String
         'dpt not implemented default
         toDPT_9xxx = "|x| Method not implemented for DPT " & dpt
 
-        tmpBin = ""
         ' These bounds are the extremes of the 2-byte float. The range check runs before the
         ' subtype check, so an out-of-range value is reported as such even for a 9.xxx subtype
         ' this method does not encode.
@@ -486,11 +484,9 @@ Public Class DPT_conversion
     ''' Same 2-byte float encoding as toDPT_9xxx, with -273 as the lower bound for a temperature.
     ''' </summary>
     Private Function toDPT_9001(ByVal dpt As String, ByVal data As Single) As String
-        Dim tmpBin As String
         'dpt not implemented default
         toDPT_9001 = "|x| Method not implemented for DPT " & dpt
 
-        tmpBin = ""
         If data >= -273 And data < 670760.97 Then
             Dim strExp As String
             Dim strMan As String
@@ -532,11 +528,9 @@ Public Class DPT_conversion
     ''' is padded to 11 bits, so negative input is rejected by the range check rather than negated.
     ''' </summary>
     Private Function toDPT_9004_6(ByVal dpt As String, ByVal data As Single) As String
-        Dim tmpBin As String
         'dpt not implemented default
         toDPT_9004_6 = "|x| Method not implemented for DPT " & dpt
 
-        tmpBin = ""
         If data >= 0 And data < 670761 Then
 
             If dpt = "9.004" Or dpt = "9.005" Or dpt = "9.006" Then
@@ -671,11 +665,9 @@ Public Class DPT_conversion
     ''' 0x00 0x03 0xE8 '.
     ''' </summary>
     Private Function toDPT_12001(ByVal dpt As String, ByVal data As Double) As String
-        Dim tmpBin As String
         'dpt not implemented default
         toDPT_12001 = "|x| Method not implemented for DPT " & dpt
 
-        tmpBin = ""
         If data >= 0 And data < 4294967296 Then
             toDPT_12001 = decToBin(data)
             toDPT_12001 = StrDup(32 - toDPT_12001.Length, "0") & toDPT_12001
@@ -1351,22 +1343,20 @@ Public Class DPT_conversion
         Dim tmp2 As String
 
         fromDPT_9001 = ""
-        Dim strUnit As String
-        Dim TrailingNumbers As String
-        strUnit = ""
-        TrailingNumbers = ""
+        Dim value As String
+        value = ""
 
         tmpBin = rawToBin(data)
         tmpBin = StrDup(16 - tmpBin.Length, "0") & tmpBin
         tmp = tmpBin.Substring(1, 4)
         tmp2 = tmpBin.Substring(0, 1) & tmpBin.Substring(5, 11)
         If tmp2.StartsWith("1") Then
-            TrailingNumbers = "-"
+            value = "-"
             tmp2 = to2Comp(tmp2)
         End If
 
-        TrailingNumbers &= binToDec(tmp2) * 2 ^ binToDec(tmp) / 100
-        fromDPT_9001 = TrailingNumbers
+        value &= binToDec(tmp2) * 2 ^ binToDec(tmp) / 100
+        fromDPT_9001 = value
         If unit Then fromDPT_9001 &= " " & Chr(176) & "C"
     End Function
 
@@ -2059,14 +2049,12 @@ Public Class DPT_conversion
     End Function
 
     Private Function to2Comp(ByVal bin As String) As String
-        Dim data As String
         Dim dataChar() As Char
         Dim init As Boolean
         Dim i As Integer
         to2Comp = ""
-        data = bin
 
-        dataChar = data.ToCharArray()
+        dataChar = bin.ToCharArray()
         ' Copies bits from the right up to and including the first 1, then inverts the rest, e.g.
         ' '00000101' gives '11111011'. The width is that of the input, so callers pad first. All
         ' zeros stay unchanged, and applying it twice returns the input, which the decoders rely
